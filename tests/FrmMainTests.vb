@@ -1,13 +1,14 @@
 Imports System.IO
 
-' Each test starts frmMain as the program does (its default instance, My.Forms.frmMain) beside
-' a window titled "Logger32" where the job needs one, and pumps messages until it sees the result.
+' Each test starts frmMain as the program does (its default instance, My.Forms.frmMain), beside
+' the Logger32 stand-in (stubs/Logger32) where the job needs a logger, and pumps messages until
+' it sees the result.
 Public Class FrmMainTests
     Implements IDisposable
-    Private ReadOnly friends As String = Path.Combine(Path.GetTempPath(), "friends.txt")
+    Private ReadOnly friends As String = Path.Combine(Path.GetTempPath(), "CheckFriendTests.txt")
     Private ReadOnly Settings As Global.CheckFriend.My.MySettings = Global.CheckFriend.My.MySettings.Default
     Private form As frmMain
-    Private logger As TestLogger32
+    Private logger As Logger32.Logger32Form
 
     Public Sub New()
         File.WriteAllLines(friends, {"K1ABC=John", "DL1ABCDEFGH Hans"})
@@ -15,7 +16,7 @@ Public Class FrmMainTests
         Logger32TextBoxhWnd = IntPtr.Zero
         Settings.AutoTransfer = False
         Settings.FileName = friends
-        Settings.FileTitle = "friends.txt"
+        Settings.FileTitle = "CheckFriendTests.txt"
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -37,11 +38,21 @@ Public Class FrmMainTests
         form.Show()
     End Sub
 
+    Private Sub StartLogger(Optional ByVal refuse As Integer = 0)
+        logger = New Logger32.Logger32Form(refuse)
+        logger.Show()
+    End Sub
+
+    ' What the logger has listed, as "Logger32 n: wParam w, lParam l".
+    Private Function Received() As List(Of String)
+        Return logger.Messages.Items.Cast(Of String)().ToList()
+    End Function
+
     ' Starts frmMain beside the logger and waits for the connection (the search runs every 5 s).
     Private Sub StartConnected()
-        logger = New TestLogger32()
+        StartLogger()
         Start()
-        Assert.True(WaitFor(Function() Connected AndAlso logger.RecordBox <> IntPtr.Zero))
+        Assert.True(WaitFor(Function() Connected AndAlso logger.recordBox <> IntPtr.Zero))
     End Sub
 
     Private Sub TakeLoggerTextBox()
@@ -58,7 +69,7 @@ Public Class FrmMainTests
         form.Dispose()
         Settings.FileName = friends
         Start()
-        Assert.Equal("friends.txt", form.Label5.Text)
+        Assert.Equal("CheckFriendTests.txt", form.Label5.Text)
         Assert.Equal(Color.Blue, form.Label5.ForeColor)
     End Sub
 
@@ -77,16 +88,17 @@ Public Class FrmMainTests
         StartConnected()
         Assert.Equal(Color.LightGreen, form.Label4.BackColor)
         Assert.Equal("Connected to Logger32 using RegisteredWindowsMessage: Logger32 1", form.Label2.Text)
-        Assert.Equal({"Logger32 1: 1, " & form.Handle.ToString(), "Logger32 1: 2, " & form.RichTextBox1.Handle.ToString()}, logger.Received)
+        Assert.Equal({"Logger32 1: wParam 1, lParam " & form.Handle.ToString(),
+                      "Logger32 1: wParam 2, lParam " & form.RichTextBox1.Handle.ToString()}, Received())
     End Sub
 
     <Fact>
     Public Sub ARefusedOfferIsFollowedByTheNextName()
-        logger = New TestLogger32(1)
+        StartLogger(1)
         Start()
         Assert.True(WaitFor(Function() Connected))
         Assert.Equal("Connected to Logger32 using RegisteredWindowsMessage: Logger32 2", form.Label2.Text)
-        Assert.Equal("Logger32 2: 1, " & form.Handle.ToString(), logger.Received(1))
+        Assert.Equal("Logger32 2: wParam 1, lParam " & form.Handle.ToString(), Received()(1))
     End Sub
 
     <Fact>
@@ -104,36 +116,38 @@ Public Class FrmMainTests
     <InlineData("<CALL:11>DL1ABCDEFGH", "DL1ABCDEFGH", "Hans", KnownColor.Blue)>
     <InlineData("<CALL:5>K9ZZZ", "K9ZZZ", "not found", KnownColor.Red)>
     Public Sub ARecordShowsTheCallAndItsNameAndAnEndOfRecordPutsBackTheTitle(ByVal record As String, ByVal callSign As String, ByVal name As String, ByVal colour As KnownColor)
-        logger = New TestLogger32()
+        StartLogger()
         Start()
-        logger.RecordBox = form.RichTextBox1.Handle
+        logger.recordBox = form.RichTextBox1.Handle
         logger.SendRecord(record)
         Assert.True(WaitFor(Function() form.Label6.Text = callSign))
         Assert.Equal(name, form.Label5.Text)
         Assert.Equal(Color.FromKnownColor(colour), form.Label5.ForeColor)
         logger.SendRecord("<EOR>")
         Assert.True(WaitFor(Function() form.Label6.Text = "CheckFriend ver1.0"))
-        Assert.Equal("friends.txt", form.Label5.Text)
+        Assert.Equal("CheckFriendTests.txt", form.Label5.Text)
         Assert.Equal(Color.Blue, form.Label5.ForeColor)
     End Sub
 
     <Fact>
     Public Sub OpeningATextFileShowsItsTitleAndKeepsIt()
         Settings.FileName = ""
+        Settings.FileTitle = ""
         Start()
         ' once the dialog is up, the file's path goes into its focused name field and Open is pressed
         Dim user As New Timer With {.Interval = 500, .Enabled = True}
         AddHandler user.Tick, Sub()
-                                  user.Stop()
                                   Dim dialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+                                  If dialog Is form Then Return
+                                  user.Stop()
                                   dialog.ActiveControl.Text = friends
                                   dialog.AcceptButton.PerformClick()
                               End Sub
         form.OpenTextFileToolStripMenuItem.PerformClick()
-        Assert.Equal("friends.txt", form.Label5.Text)
+        Assert.Equal("CheckFriendTests.txt", form.Label5.Text)
         Assert.Equal(Color.Blue, form.Label5.ForeColor)
         Assert.Equal(friends, Settings.FileName)
-        Assert.Equal("friends.txt", Settings.FileTitle)
+        Assert.Equal("CheckFriendTests.txt", Settings.FileTitle)
     End Sub
 
     <Fact>
@@ -161,16 +175,17 @@ Public Class FrmMainTests
         For Each button In {form.Command2, form.Command4, form.Command3, form.Command5}
             button.PerformClick()
         Next
-        Assert.True(WaitFor(Function() logger.Received.Count = 8))
-        Assert.Equal({"Logger32 1: 25, 1", "Logger32 1: 26, 1", "Logger32 1: 11, 0", "Logger32 1: 12, 0",
-                      "Logger32 1: 25, 0", "Logger32 1: 26, 0"}, logger.Received.Skip(2))
+        Assert.True(WaitFor(Function() Received().Count = 8))
+        Assert.Equal({"Logger32 1: wParam 25, lParam 1", "Logger32 1: wParam 26, lParam 1",
+                      "Logger32 1: wParam 11, lParam 0", "Logger32 1: wParam 12, lParam 0",
+                      "Logger32 1: wParam 25, lParam 0", "Logger32 1: wParam 26, lParam 0"}, Received().Skip(2))
     End Sub
 
     <Fact>
     Public Sub ClosingWhenConnectedRelinquishesTheLogger()
         StartConnected()
         form.Button1.PerformClick()
-        Assert.True(WaitFor(Function() logger.Received.Count = 3))
-        Assert.Equal("Logger32 1: 4, 0", logger.Received(2))
+        Assert.True(WaitFor(Function() Received().Count = 3))
+        Assert.Equal("Logger32 1: wParam 4, lParam 0", Received()(2))
     End Sub
 End Class

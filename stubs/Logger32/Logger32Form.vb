@@ -12,10 +12,11 @@ Public Class Logger32Form
 
     Private ReadOnly names As New List(Of Integer)
     Private refusals As Integer
-    Private client, recordBox As IntPtr
+    Private client As IntPtr
     Private connection As Integer
-    Private ReadOnly Messages As New ListBox With {.Dock = DockStyle.Fill}
-    Private ReadOnly TextBox As New TextBox With {.Dock = DockStyle.Top}
+    Friend recordBox As IntPtr
+    Friend ReadOnly Messages As New ListBox With {.Dock = DockStyle.Fill}
+    Friend ReadOnly TextBox As New TextBox With {.Dock = DockStyle.Top}
     Private ReadOnly CallField As New TextBox With {.Width = 90}
     Private ReadOnly Radio As New NumericUpDown With {.Width = 40, .Value = 1}
     Private WithEvents SendCall As New Button With {.Text = "Call", .AutoSize = True}
@@ -32,6 +33,8 @@ Public Class Logger32Form
         buttons.Controls.AddRange({CallField, SendCall, SendEor, Radio, Post99, Post105})
         Controls.AddRange({Messages, TextBox, buttons})
         Text = "Logger32"
+        StartPosition = FormStartPosition.Manual
+        Location = New Drawing.Point(240, 0)
         ClientSize = New Drawing.Size(420, 260)
     End Sub
 
@@ -58,12 +61,17 @@ Public Class Logger32Form
         MyBase.WndProc(m)
     End Sub
 
+    ' Sends text to CheckFriend's record box, as the logger does with each record.
+    Friend Sub SendRecord(ByVal text As String)
+        SendMessage(recordBox, WM_SETTEXT, 0, text)
+    End Sub
+
     Private Sub SendCall_Click(sender As Object, e As EventArgs) Handles SendCall.Click
-        SendMessage(recordBox, WM_SETTEXT, 0, "<CALL:" & CallField.Text.Length & ">" & CallField.Text)
+        SendRecord("<CALL:" & CallField.Text.Length & ">" & CallField.Text)
     End Sub
 
     Private Sub SendEor_Click(sender As Object, e As EventArgs) Handles SendEor.Click
-        SendMessage(recordBox, WM_SETTEXT, 0, "<EOR>")
+        SendRecord("<EOR>")
     End Sub
 
     Private Sub Post99_Click(sender As Object, e As EventArgs) Handles Post99.Click

@@ -13,8 +13,9 @@ Public Class MessageHook
     End Sub
 
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        If m.Msg <> WM_SETTEXT Then Return False
         Dim target As Control = Control.FromHandle(m.HWnd)
-        If m.Msg <> WM_SETTEXT OrElse target Is Nothing Then Return False
+        If target Is Nothing Then Return False
         Dim text As New StringBuilder(65536)
         GetWindowText(m.HWnd, text, text.Capacity)
         target.Text = text.ToString()
