@@ -93,6 +93,7 @@ int PostMessageA(long hWnd, unsigned int msg, long wParam, long lParam)
 /* WM_SETTEXT leaves its text as a property of hWnd for GetWindowTextA; every message is posted. */
 long SendMessageA(long hWnd, unsigned int msg, long wParam, long lParam)
 {
+    if (!hWnd) return 0; /* no window: nothing is sent, as on Windows */
     if (msg == WM_SETTEXT)
         XChangeProperty(display(), hWnd, text_atom(), XInternAtom(display(), "UTF8_STRING", False), 8,
                         PropModeReplace, (unsigned char *)lParam, strlen((char *)lParam));
