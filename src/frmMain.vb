@@ -197,6 +197,11 @@ Public Class frmMain
         tempString = ""
         Dim filepath = FileName
         If FileName = "" Then Exit Sub
+        If Not File.Exists(filepath) Then
+            Label5.Text = "Select Text file first"
+            Label5.ForeColor = Color.Red
+            Exit Sub
+        End If
         Using sr As New System.IO.StreamReader(filepath, System.Text.Encoding.Default)
             While sr.Peek > -1
                 strLine = sr.ReadLine
@@ -211,7 +216,7 @@ Public Class frmMain
                     flag = True
                     strLine = Replace(strLine, ",", "  ")
                     tempString = tempString + strLine + vbCrLf
-                    strName = strSplitArray(1)
+                    If UBound(strSplitArray) > 0 Then strName = strSplitArray(1) Else strName = ""
                 End If
             End While
             If (Not flag) And (strCall <> "") Then

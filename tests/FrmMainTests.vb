@@ -11,7 +11,7 @@ Public Class FrmMainTests
     Private logger As Logger32.Logger32Form
 
     Public Sub New()
-        File.WriteAllLines(friends, {"K1ABC=John", "DL1ABCDEFGH Hans"})
+        File.WriteAllLines(friends, {"K1ABC=John", "DL1ABCDEFGH Hans", "W1AW"})
         Connected = False
         Logger32TextBoxhWnd = IntPtr.Zero
         Settings.AutoTransfer = False
@@ -115,6 +115,7 @@ Public Class FrmMainTests
     <InlineData("<CALL:5>K1ABC", "K1ABC", "John", KnownColor.Blue)>
     <InlineData("<CALL:11>DL1ABCDEFGH", "DL1ABCDEFGH", "Hans", KnownColor.Blue)>
     <InlineData("<CALL:5>K9ZZZ", "K9ZZZ", "not found", KnownColor.Red)>
+    <InlineData("<CALL:4>W1AW", "W1AW", "", KnownColor.Blue)>
     Public Sub ARecordShowsTheCallAndItsNameAndAnEndOfRecordPutsBackTheTitle(ByVal record As String, ByVal callSign As String, ByVal name As String, ByVal colour As KnownColor)
         StartLogger()
         Start()
@@ -127,6 +128,18 @@ Public Class FrmMainTests
         Assert.True(WaitFor(Function() form.Label6.Text = "CheckFriend ver1.0"))
         Assert.Equal("CheckFriendTests.txt", form.Label5.Text)
         Assert.Equal(Color.Blue, form.Label5.ForeColor)
+    End Sub
+
+    <Fact>
+    Public Sub ARecordAfterTheFileIsGoneAsksForAFile()
+        Settings.FileName = friends & ".gone"
+        StartLogger()
+        Start()
+        logger.recordBox = form.RichTextBox1.Handle
+        logger.SendRecord("<CALL:5>K1ABC")
+        Assert.True(WaitFor(Function() form.Label6.Text = "K1ABC"))
+        Assert.Equal("Select Text file first", form.Label5.Text)
+        Assert.Equal(Color.Red, form.Label5.ForeColor)
     End Sub
 
     <Fact>
