@@ -55,6 +55,15 @@ Public Class FrmMainTests
         Assert.True(WaitFor(Function() Connected AndAlso logger.recordBox <> IntPtr.Zero))
     End Sub
 
+    ' Starts frmMain with the logger pointed at its record box, and waits until the record's call shows.
+    Private Sub ShowRecord(ByVal record As String, ByVal callSign As String)
+        StartLogger()
+        Start()
+        logger.recordBox = form.RichTextBox1.Handle
+        logger.SendRecord(record)
+        Assert.True(WaitFor(Function() form.Label6.Text = callSign))
+    End Sub
+
     Private Sub TakeLoggerTextBox()
         form.Command3.PerformClick()
         Assert.True(WaitFor(Function() Logger32TextBoxhWnd = logger.TextBox.Handle))
@@ -117,11 +126,7 @@ Public Class FrmMainTests
     <InlineData("<CALL:5>K9ZZZ", "K9ZZZ", "not found", KnownColor.Red)>
     <InlineData("<CALL:4>W1AW", "W1AW", "", KnownColor.Blue)>
     Public Sub ARecordShowsTheCallAndItsNameAndAnEndOfRecordPutsBackTheTitle(ByVal record As String, ByVal callSign As String, ByVal name As String, ByVal colour As KnownColor)
-        StartLogger()
-        Start()
-        logger.recordBox = form.RichTextBox1.Handle
-        logger.SendRecord(record)
-        Assert.True(WaitFor(Function() form.Label6.Text = callSign))
+        ShowRecord(record, callSign)
         Assert.Equal(name, form.Label5.Text)
         Assert.Equal(Color.FromKnownColor(colour), form.Label5.ForeColor)
         logger.SendRecord("<EOR>")
@@ -133,11 +138,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub ARecordAfterTheFileIsGoneAsksForAFile()
         Settings.FileName = friends & ".gone"
-        StartLogger()
-        Start()
-        logger.recordBox = form.RichTextBox1.Handle
-        logger.SendRecord("<CALL:5>K1ABC")
-        Assert.True(WaitFor(Function() form.Label6.Text = "K1ABC"))
+        ShowRecord("<CALL:5>K1ABC", "K1ABC")
         Assert.Equal("Select Text file first", form.Label5.Text)
         Assert.Equal(Color.Red, form.Label5.ForeColor)
     End Sub
