@@ -195,14 +195,13 @@ Public Class frmMain
     Private Sub Check()
         flag = False
         tempString = ""
-        Dim filepath = FileName
         If FileName = "" Then Exit Sub
-        If Not File.Exists(filepath) Then
+        If Not File.Exists(FileName) Then
             Label5.Text = "Select Text file first"
             Label5.ForeColor = Color.Red
             Exit Sub
         End If
-        Using sr As New System.IO.StreamReader(filepath, System.Text.Encoding.Default)
+        Using sr As New StreamReader(FileName, System.Text.Encoding.Default)
             While sr.Peek > -1
                 strLine = sr.ReadLine
                 ' Both "=" and spaces count as separators, so "K1ABC=John" gives the fields K1ABC
