@@ -16,7 +16,7 @@ Public Class frmMain
         If m.Msg = L32Msg Then
             Select Case m.WParam
                 Case 0    ' Acknowledgement of registered message from Logger32
-                    Label2.Text = Label2.Text & vbCrLf & "Logger32 replied with " & CStr(CInt(m.LParam))
+                    Label2.Text = Label2.Text & vbCrLf & "Logger32 replied with " & CInt(m.LParam)
                     ' An LParam of zero means this registered message was refused, so a short
                     ' retry delay is set and the timer tries the next name.
                     If m.LParam = 0 Then ' Not accepted
@@ -38,7 +38,7 @@ Public Class frmMain
                     ' only brings the logger forward.
                     Logger32TextBoxhWnd = m.LParam
                 Case 99
-                    RadioInUse = "Using Radio " & CStr(CInt(m.LParam))
+                    RadioInUse = "Using Radio " & CInt(m.LParam)
                 Case 100
                 Case 101
                 Case 105
