@@ -114,7 +114,7 @@ Public Class frmMain
             Exit Sub
         End If
 
-        If RichTextBox1.Text = "" Then : Exit Sub : End If
+        If RichTextBox1.Text = "" Then Exit Sub
         RichTextBox1.SelectionStart = Len(RichTextBox1.Text)
         posCall = InStr(RichTextBox1.Text, "<CALL:") ' is CALL in progress
         If posCall <> 0 Then
