@@ -5,9 +5,9 @@ Public Class frmMain
     Dim strCall As String
     Dim FileName As String
     Dim FileTitle As String
-    Dim flag As Boolean
+    Dim found As Boolean
     Dim strLine As String
-    Dim tempString As String
+    Dim matchedLines As String
     Dim strSplitArray() As String
     Dim strName As String
     Private mousePoint As Point
@@ -193,8 +193,8 @@ Public Class frmMain
         End If
     End Sub
     Private Sub Check()
-        flag = False
-        tempString = ""
+        found = False
+        matchedLines = ""
         If FileName = "" Then Exit Sub
         If Not File.Exists(FileName) Then
             Label5.Text = "Select Text file first"
@@ -212,13 +212,13 @@ Public Class frmMain
                 ' The match is exact and case-sensitive. When several lines match, the last one
                 ' sets the name.
                 If strSplitArray(0) = strCall Then
-                    flag = True
+                    found = True
                     strLine = Replace(strLine, ",", "  ")
-                    tempString = tempString + strLine + vbCrLf
+                    matchedLines = matchedLines + strLine + vbCrLf
                     If UBound(strSplitArray) > 0 Then strName = strSplitArray(1) Else strName = ""
                 End If
             End While
-            If (Not flag) And (strCall <> "") Then
+            If (Not found) And (strCall <> "") Then
                 Label5.Text = "not found"
                 Label5.ForeColor = Color.Red
             Else
