@@ -14,13 +14,13 @@ Module Module1
     Public Logger32TextBoxhWnd As IntPtr  ' Logger32's text box, target of WM_SETTEXT
     Public Connected As Boolean
     Public rejectRetry As Integer         ' milli-seconds between the registered messages tried
-    Public isLogger32There As Integer     ' milli-seconds between looks for Logger32
-    Public tBuffer As String              ' the name of the registered message in use
+    Public lookForLogger32Interval As Integer ' milli-seconds between looks for Logger32
+    Public L32MsgName As String           ' the name of the registered message in use
     Public RadioInUse As String
 
-    ' The timer looks for Logger32 every isLogger32There milli-seconds until it is found.
+    ' The timer looks for Logger32 every lookForLogger32Interval milli-seconds until it is found.
     Public Sub connectToLogger32()
-        frmMain.Timer.Interval = isLogger32There
+        frmMain.Timer.Interval = lookForLogger32Interval
         frmMain.Timer.Enabled = True
     End Sub
 End Module

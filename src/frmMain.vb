@@ -25,7 +25,7 @@ Public Class frmMain
                         Timer.Enabled = True
                     Else
                         Connected = True
-                        Label2.Text = "Connected to Logger32 using RegisteredWindowsMessage: " & tBuffer
+                        Label2.Text = "Connected to Logger32 using RegisteredWindowsMessage: " & L32MsgName
                         Label4.BackColor = Color.LightGreen
                         ' Handing over the RichTextBox handle is what lets its TextChanged handler
                         ' see the record text and look up the call.
@@ -84,7 +84,7 @@ Public Class frmMain
         GhW = Handle
         Timer.Enabled = False
         rejectRetry = 200           ' milli-seconds to delay before trying to reconnect
-        isLogger32There = 5000      ' milli-seconds to delay before trying to connect to Logger32
+        lookForLogger32Interval = 5000      ' milli-seconds to delay before trying to connect to Logger32
         connectToLogger32()         ' Start by trying to find Logger32 and communicate with it
         AutoTransferToolStripMenuItem.Checked = My.Settings.AutoTransfer
         ' TextBox1 and TextBox2 are bound to settings, so the last chosen file is used again at
@@ -133,38 +133,38 @@ Public Class frmMain
         End If
     End Sub
     Private Sub Timer_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer.Tick
-        ' The interval tells the two phases apart. isLogger32There means the Logger32 window is
-        ' still being looked for. Any other value means the last registered message was rejected,
-        ' so the next name is tried.
-        If (Timer.Interval = isLogger32There) Then
+        ' The interval tells the two phases apart. lookForLogger32Interval means the Logger32
+        ' window is still being looked for. Any other value means the last registered message was
+        ' rejected, so the next name is tried.
+        If (Timer.Interval = lookForLogger32Interval) Then
             L32hWnd = FindWindow(vbNullString, "Logger32")   ' get Logger32 window handle
             ' can only register a message with its own hwnd
             If L32hWnd = 0 Then Exit Sub ' Logger32 not there yet, do not start this timer up again
             Timer.Enabled = False
             L32Msg = RegisterWindowMessage("Logger32 1")
-            tBuffer = "Logger32 1"
+            L32MsgName = "Logger32 1"
             PostMessage(L32hWnd, L32Msg, 1, GhW)
         Else
             ' The names "Logger32 1" to "Logger32 5" are tried in turn. Each reject in WndProc
             ' turns the timer back on and so moves one step on. After the fifth reject the attempt
             ' ends.
             If L32Msg = RegisterWindowMessage("Logger32 1") Then
-                tBuffer = "Logger32 2"
+                L32MsgName = "Logger32 2"
                 L32Msg = RegisterWindowMessage("Logger32 2")
                 PostMessage(L32hWnd, L32Msg, 1, GhW)
                 Label2.Text = "Attempting connection with Logger32 2"
             ElseIf L32Msg = RegisterWindowMessage("Logger32 2") Then
-                tBuffer = "Logger32 3"
+                L32MsgName = "Logger32 3"
                 L32Msg = RegisterWindowMessage("Logger32 3")
                 PostMessage(L32hWnd, L32Msg, 1, GhW)
                 Label2.Text = "Attempting connection with Logger32 3"
             ElseIf L32Msg = RegisterWindowMessage("Logger32 3") Then
-                tBuffer = "Logger32 4"
+                L32MsgName = "Logger32 4"
                 L32Msg = RegisterWindowMessage("Logger32 4")
                 PostMessage(L32hWnd, L32Msg, 1, GhW)
                 Label2.Text = "Attempting connection with Logger32 4"
             ElseIf L32Msg = RegisterWindowMessage("Logger32 4") Then
-                tBuffer = "Logger32 5"
+                L32MsgName = "Logger32 5"
                 L32Msg = RegisterWindowMessage("Logger32 5")
                 PostMessage(L32hWnd, L32Msg, 1, GhW)
                 Label2.Text = "Attempting connection with Logger32 5"
