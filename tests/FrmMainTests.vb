@@ -1,7 +1,7 @@
 Imports System.IO
 
 ' Each test starts frmMain as the program does (its default instance, My.Forms.frmMain), beside
-' the Logger32 stand-in (stubs/Logger32) where the job needs a logger, and pumps messages until
+' the Logger32 stand-in (stubs/Logger32) where the test needs a logger, and pumps messages until
 ' it sees the result.
 Public Class FrmMainTests
     Implements IDisposable

@@ -1,4 +1,4 @@
-' Stand-in for the Logger32 logging program, no more than CheckFriend's jobs need: it answers the
+' Stand-in for the Logger32 logging program, no more than CheckFriend uses: it answers the
 ' registered messages "Logger32 1" ... "Logger32 5" (a number on its command line says how many
 ' offers to refuse first), lists every message it gets, sends a call or <EOR> to the record box
 ' with WM_SETTEXT, posts 99 and 105, and its text box shows what CheckFriend sends it.
